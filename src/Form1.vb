@@ -7,6 +7,8 @@ Public Class Form1
     Private SPort As New IO.Ports.SerialPort
 
     Private Sub btConeck_Click() Handles btConeck.Click
+        MBus.Open(txtCom.Text, txtBaudRate.Text)
+        Label1.Text = MBus.modbusStatus
     End Sub
 
     Private Sub btBaca_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btBaca.Click
