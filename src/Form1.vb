@@ -14,9 +14,13 @@ Public Class Form1
     Private Sub btBaca_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btBaca.Click
         Timer2.Enabled = True
         Dim addrow As Integer = 1
-        Dim START_ADDR As Long = CLng(Val(dgTags.Rows(addrow).Cells(0).Value))
+        Dim START_ADDR As Long = CLng(Val(txtADDR.Text))
         Dim QTY As Integer = Val(ID.Text)
         Dim LEN As String = txtADDRL.Text
+        dgTags.Rows.Clear()
+        For addrow = 0 To LEN / 2 - 1
+            dgTags.Rows.Add("", START_ADDR + addrow * 2)
+        Next
         ' Turns 4xxxx register numbers into zero-based addresses, e.g. 43060 becomes 3059.
         Dim ADDR As Object = START_ADDR - 40001
         Do While MBus.SendFc3(QTY, ADDR, LEN) = False

@@ -28,6 +28,44 @@ Public Class Form1Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub BacaFillsTheGridAndSavesRow0()
+        Dim M2 As String = EmptyM2()
+        Using cable As New Cable, form As New Form1
+            Dim device As Process = Process.Start("mono", "Device.exe DEV 2 43060 230.5 231.25 229.75 49.5 12.5 0.75")
+            Try
+                form.Show()
+                form.btConeck.PerformClick()
+                form.btBaca.PerformClick()
+                Dim rows = form.dgTags.Rows.Cast(Of DataGridViewRow)().Where(Function(row) Not row.IsNewRow)
+                Assert.Equal("43060 43062 43064 43066 43068", String.Join(" ", rows.Select(Function(row) row.Cells(1).Value)))
+                Assert.Equal("230.5 231.25 229.75 49.5 12.5", String.Join(" ", rows.Select(Function(row) row.Cells(2).Value)))
+                Assert.Equal("Polling: OK", form.statPolling.Text)
+                Assert.Equal("43060,230.5", File.ReadAllText(M2).TrimEnd())
+            Finally
+                device.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Button1SavesRow0()
+        Dim M2 As String = EmptyM2()
+        Using form As New Form1
+            form.Show()
+            form.dgTags.Rows.Add("", 43062, 231.25F)
+            form.Button1.PerformClick()
+            Assert.Equal("43062,231.25", File.ReadAllText(M2).TrimEnd())
+        End Using
+    End Sub
+
+    ' The folder that the web page reads, under the working folder (MONO_IOMAP=all), without M2.txt.
+    Shared Function EmptyM2() As String
+        Directory.CreateDirectory("C:/wamp/www/SIDP_MELRAVIK/RTU")
+        File.Delete("C:/wamp/www/SIDP_MELRAVIK/RTU/M2.txt")
+        Return "C:/wamp/www/SIDP_MELRAVIK/RTU/M2.txt"
+    End Function
+
     ' Runs the form's timers until done holds, for three seconds at the most.
     Shared Function PumpUntil(ByVal done As Func(Of Boolean)) As Boolean
         Dim deadline As Date = Now.AddSeconds(3)
