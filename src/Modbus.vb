@@ -35,8 +35,9 @@ Namespace Modbus_S
             request(6) = crc And 255
             request(7) = crc >> 8
             sp.Write(request, 0, 8)
-            ' Slave, function, then the byte count, or the exception code where the function has 0x80 set.
-            Dim reply(255) As Byte
+            ' Slave, function, then the byte count (up to 255 data bytes and the CRC follow), or the
+            ' exception code where the function has 0x80 set.
+            Dim reply(259) As Byte
             Try
                 ReadInto(reply, 0, 3)
                 Dim size As Integer = If((reply(1) And &H80) = 0, reply(2) + 5, 5)
