@@ -61,9 +61,10 @@ Public Class Form1Tests
 
     ' The folder that the web page reads, under the working folder (MONO_IOMAP=all), without M2.txt.
     Shared Function EmptyM2() As String
-        Directory.CreateDirectory("C:/wamp/www/SIDP_MELRAVIK/RTU")
-        File.Delete("C:/wamp/www/SIDP_MELRAVIK/RTU/M2.txt")
-        Return "C:/wamp/www/SIDP_MELRAVIK/RTU/M2.txt"
+        Dim M2 As String = "C:/wamp/www/SIDP_MELRAVIK/RTU/M2.txt"
+        Directory.CreateDirectory(Path.GetDirectoryName(M2))
+        File.Delete(M2)
+        Return M2
     End Function
 
     ' Runs the form's timers until done holds, for three seconds at the most.
