@@ -23,9 +23,15 @@ Public Class Form1
         Next
         ' Turns 4xxxx register numbers into zero-based addresses, e.g. 43060 becomes 3059.
         Dim ADDR As Object = START_ADDR - 40001
-        Do While MBus.SendFc3(QTY, ADDR, LEN) = False
+        ' Three tries at the most; Baca stays off meanwhile, as DoEvents would let a second click in.
+        btBaca.Enabled = False
+        Dim tries As Integer = 1
+        Do While MBus.SendFc3(QTY, ADDR, LEN) = False AndAlso tries < 3
+            tries += 1
             Application.DoEvents()
         Loop
+        btBaca.Enabled = True
+        Label1.Text = MBus.modbusStatus
     End Sub
     
     Sub MsgReceived(ByVal b As Byte())

@@ -35,6 +35,8 @@ Public Class Form1Tests
             Dim device As Process = Process.Start("mono", "Device.exe DEV 2 43060 230.5 231.25 229.75 49.5 12.5 0.75")
             Try
                 form.Show()
+                form.btBaca.PerformClick()
+                Assert.Equal("Port not open", form.Label1.Text)
                 form.btConeck.PerformClick()
                 form.btBaca.PerformClick()
                 Dim rows = form.dgTags.Rows.Cast(Of DataGridViewRow)().Where(Function(row) Not row.IsNewRow)
