@@ -15,7 +15,7 @@ Public Class Form1
         Timer2.Enabled = True
         Dim addrow As Integer = 1
         Dim START_ADDR As Long = CLng(Val(txtADDR.Text))
-        Dim QTY As Integer = Val(ID.Text)
+        Dim SLAVE_ID As Integer = Val(ID.Text)
         Dim LEN As String = txtADDRL.Text
         dgTags.Rows.Clear()
         For addrow = 0 To LEN / 2 - 1
@@ -26,7 +26,7 @@ Public Class Form1
         ' Three tries at the most; Baca stays off meanwhile, as DoEvents would let a second click in.
         btBaca.Enabled = False
         Dim tries As Integer = 1
-        Do While MBus.SendFc3(QTY, ADDR, LEN) = False AndAlso tries < 3
+        Do While MBus.SendFc3(SLAVE_ID, ADDR, LEN) = False AndAlso tries < 3
             tries += 1
             Application.DoEvents()
         Loop
