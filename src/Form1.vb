@@ -13,7 +13,7 @@ Public Class Form1
 
     Private Sub btBaca_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btBaca.Click
         Timer2.Enabled = True
-        Dim addrow As Integer = 1
+        Dim addrow As Integer
         Dim START_ADDR As Long = CLng(Val(txtADDR.Text))
         Dim SLAVE_ID As Integer = Val(ID.Text)
         Dim LEN As String = txtADDRL.Text
@@ -35,13 +35,13 @@ Public Class Form1
     End Sub
     
     Sub MsgReceived(ByVal b As Byte())
-        Dim addr As Integer = 3
+        Dim addr As Integer
         ' b(2) is the reply's byte count and data starts at b(3), so len is the last data index;
         ' 10 registers give 20 bytes and len 22.
         Dim len As Integer = b(2) + 2
         Dim addrow As Integer
         For addr = 3 To len Step 1
-            Dim byteFloat As Byte() = New [Byte](3) {}
+            Dim byteFloat As Byte() = New Byte(3) {}
             ' Registers arrive high byte first and BitConverter reads the host's order (low byte
             ' first on Windows), so the four bytes are reversed.
             byteFloat(0) = b(addr + 3)
